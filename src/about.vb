@@ -1,0 +1,36 @@
+Imports OpenNETCF.Windows.Forms
+
+Public Class about
+
+    Private activated_once As Boolean
+
+    Private Sub about_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+
+        ' Activated fires whenever the form regains focus, so without this guard the text would
+        ' gain another prefix and the form would scale again.
+        If activated_once Then Exit Sub
+        activated_once = True
+
+        Label1.Text = "app-site.example " & CurrentVersion & Label1.Text
+
+        Set_resolution()
+
+    End Sub
+
+    Private Sub about_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+        Dim frm7 As New Form1
+        frm7.Show()
+        Me.Hide()
+    End Sub
+
+    Private Sub Set_resolution()
+        ' set auto orientated resolution
+        Dim ratio_H As Single = SystemInformation2.PrimaryMonitorSize.Height / 320
+        ' Ratios against the 240x320 design size: a 480x640 screen gives 2 on both axes.
+        Dim ratio_W As Single = SystemInformation2.PrimaryMonitorSize.Width / 240
+        Dim now_ratio = New SizeF(ratio_W, ratio_H)
+        Me.Scale(now_ratio)
+        ' from now on, we will able to set controls location with the normal resolution according to VGA (240 X 320), and we need to set font manually
+    End Sub
+
+End Class
