@@ -303,7 +303,7 @@ Public Class Form1
                                     NewAppointment.ReminderMinutesBeforeStart = 30
                                 Case "45 minutes"
                                     NewAppointment.ReminderMinutesBeforeStart = 45
-                                Case "1 hours"
+                                Case "1 hour"
                                     NewAppointment.ReminderMinutesBeforeStart = 60
                                 Case "2 hours"
                                     NewAppointment.ReminderMinutesBeforeStart = 120
@@ -351,7 +351,7 @@ Public Class Form1
         vScaleFA = myMonitorSize.Height / 320
         myMonitorSize = OpenNETCF.Windows.Forms.SystemInformation2.PrimaryMonitorSize
         hScaleFA = myMonitorSize.Width / 240
-        Dim factor As New SizeF(vScaleFA, hScaleFA)
+        Dim factor As New SizeF(hScaleFA, vScaleFA)
         Me.Scale(factor)
         TouchListBox1.Width = hScaleFA * 240
         TouchListBox1.ItemHeight = vScaleFA * 50

@@ -1,5 +1,4 @@
-Module Module1
-    Public CurrentVersion As String = "1.3.0"
+Partial Module Module1
     ''' <summary>
     ''' Module-level, so reset each launch; set True after prompting once.
     ''' </summary>

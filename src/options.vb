@@ -9,7 +9,12 @@ Public Class options
     Dim Text1 As String
     Dim Text2 As String
 
+    Private activated_once As Boolean
+
     Private Sub options_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+        ' Activated fires whenever the form regains focus: scale once.
+        If activated_once Then Exit Sub
+        activated_once = True
         Set_resolution()
     End Sub
 
