@@ -2,7 +2,6 @@
 ' plain owner-drawn list with the members that Form1 and its designer use. A tap selects the row
 ' under it and raises ItemClick; a drag longer than MoveThreshold scrolls the list instead. The
 ' slide animation is a renderer and is not rebuilt. LicenseKey is only kept: no key is checked.
-Imports System.Collections.Generic
 
 Namespace mirabyte.Mobile.TouchControls
 

@@ -4,10 +4,8 @@
 ' after the port (its own folder when none is given). fixtures.txt holds one fixture a line:
 ' Sport#League#Home#Away#Start#End#Body, times in UTC as yyyy-MM-dd HH:mm, the date alone twice
 ' for an all-day fixture. dlcab.php sends the stand-in update package built beside this program.
-Imports System.Collections.Generic
 Imports System.Collections.Specialized
 Imports System.IO
-Imports System.Linq
 Imports System.Net
 Imports System.Text
 
