@@ -46,7 +46,8 @@ Module Phone
         For Each pair In {"AskBeforeConnecting=False", "AskBeforeAdding=False", "IncludeLeague=False", "USStyle=False",
                           "SetReminder=False", "CheckForUpdates=False", "Status=Free", "Sensitivity=Private",
                           "Category=velraLin.com", "Reminder=None"}.Concat(options)
-            key.SetValue(pair.Split("="c)(0), pair.Split("="c)(1))
+            Dim nameValue() As String = pair.Split("="c)
+            key.SetValue(nameValue(0), nameValue(1))
         Next
     End Sub
 
