@@ -57,7 +57,10 @@ Public Class Form1
 
         End If
 
-        If MsgBoxResult = MsgBoxResult.No Then Application.Exit()
+        If MsgBoxResult = MsgBoxResult.No Then
+            Application.Exit()
+            Exit Sub
+        End If
 
         If Registry.CurrentUser.CreateSubKey("SOFTWARE\velraLin.com\").GetValue("CheckForUpdates") And AlreadyAskedToUpdate = False Then
             Dim ServerUri As New Uri("http://www.velraLin.com/wmlatestver.php")
@@ -106,7 +109,7 @@ Public Class Form1
 
     Private Sub SStep1()
         MenuItem2.Enabled = True
-        Dim ServerUri As New Uri("http://www.velraLin.com/wmdl.php?step=2&sport=" & SSport)
+        Dim ServerUri As New Uri("http://www.velraLin.com/wmdl.php?step=2&sport=" & Uri.EscapeDataString(SSport))
         StatusUpdate("Connecting...")
         ErrorCode = 20
         If ServerUri.Scheme = Uri.UriSchemeHttp Then
@@ -135,7 +138,7 @@ Public Class Form1
 
     Private Sub SStep2()
         MenuItem2.Enabled = True
-        Dim ServerUri As New Uri("http://www.velraLin.com/wmdl.php?step=3&sport=" & SSport & "&league=" & SLeague)
+        Dim ServerUri As New Uri("http://www.velraLin.com/wmdl.php?step=3&sport=" & Uri.EscapeDataString(SSport) & "&league=" & Uri.EscapeDataString(SLeague))
         StatusUpdate("Connecting...")
         If ServerUri.Scheme = Uri.UriSchemeHttp Then
             Try
@@ -164,7 +167,7 @@ Public Class Form1
         Dim MyOutlookSession As New Microsoft.WindowsMobile.PocketOutlook.OutlookSession() 'access the pocket outlook data
         ErrorCode = 30
         Dim AppointmentCollection As Microsoft.WindowsMobile.PocketOutlook.AppointmentCollection = MyOutlookSession.Appointments.Items
-        Dim ServerUri As New Uri("http://www.velraLin.com/wmdl.php?step=4&sport=" & SSport & "&league=" & SLeague & "&team=" & STeam)
+        Dim ServerUri As New Uri("http://www.velraLin.com/wmdl.php?step=4&sport=" & Uri.EscapeDataString(SSport) & "&league=" & Uri.EscapeDataString(SLeague) & "&team=" & Uri.EscapeDataString(STeam))
         StatusUpdate("Connecting...")
         If ServerUri.Scheme = Uri.UriSchemeHttp Then
             Try
@@ -341,6 +344,7 @@ Public Class Form1
                 StatusUpdate("Network error! Error code=" & ErrorCode.ToString)
             End Try
         End If
+        MyOutlookSession.Dispose()
 
     End Sub
 
@@ -363,61 +367,71 @@ Public Class Form1
         Dim ServerUri As New Uri("http://www.velraLin.com/wmlatestver.php")
         Dim LatestVer, DownloadStr As String
         StatusUpdate("Checking for update...")
-        Dim ClientRequest As System.Net.HttpWebRequest = _
-                            System.Net.HttpWebRequest.Create(ServerUri)
-        ClientRequest.UserAgent = "ClientApp" & CurrentVersion
-        ClientRequest.Referer = "ClientApp" & CurrentVersion
-        Dim ClientResponse As System.Net.HttpWebResponse = _
-                        ClientRequest.GetResponse()
-        Dim Clientinstream As New System.IO.StreamReader( _
-                            ClientResponse.GetResponseStream())
-        LatestVer = Clientinstream.ReadToEnd()
-        StatusUpdate("")
-        ClientResponse.Close()
-        If LatestVer > CurrentVersion Then
-            If MsgBox("Download upgrade?", MsgBoxStyle.YesNo, "Newer version available!") = MsgBoxResult.Yes Then
-                Dim ServerCabRequest As System.Net.HttpWebRequest
-                Dim ServerCabResponse As System.Net.HttpWebResponse
-                Dim binReader As System.IO.BinaryReader
-                Dim binBytes As Byte()
-                Dim ServerUriCab As New Uri("http://www.velraLin.com/dlcab.php")
-                ServerCabRequest = System.Net.HttpWebRequest.Create(ServerUriCab)
-                ServerCabResponse = ServerCabRequest.GetResponse
-                Dim i As Integer = 0
-                Dim ByteCount As Integer = 0
-                Dim K As Integer
-                Dim LastPercent As Integer
-                Dim fw As New System.IO.FileStream("\velraLin.cab", System.IO.FileMode.Create)
-                binReader = New System.IO.BinaryReader(ServerCabResponse.GetResponseStream)
+        Try
+            Dim ClientRequest As System.Net.HttpWebRequest = _
+                                System.Net.HttpWebRequest.Create(ServerUri)
+            ClientRequest.UserAgent = "ClientApp" & CurrentVersion
+            ClientRequest.Referer = "ClientApp" & CurrentVersion
+            Dim ClientResponse As System.Net.HttpWebResponse = _
+                            ClientRequest.GetResponse()
+            Dim Clientinstream As New System.IO.StreamReader( _
+                                ClientResponse.GetResponseStream())
+            LatestVer = Clientinstream.ReadToEnd()
+            StatusUpdate("")
+            ClientResponse.Close()
+            If LatestVer > CurrentVersion Then
+                If MsgBox("Download upgrade?", MsgBoxStyle.YesNo, "Newer version available!") = MsgBoxResult.Yes Then
+                    Dim ServerCabRequest As System.Net.HttpWebRequest
+                    Dim ServerCabResponse As System.Net.HttpWebResponse
+                    Dim binReader As System.IO.BinaryReader
+                    Dim binBytes As Byte()
+                    Dim ServerUriCab As New Uri("http://www.velraLin.com/dlcab.php")
+                    ServerCabRequest = System.Net.HttpWebRequest.Create(ServerUriCab)
+                    ServerCabResponse = ServerCabRequest.GetResponse
+                    Dim i As Integer = 0
+                    Dim ByteCount As Integer = 0
+                    Dim K As Integer
+                    Dim LastPercent As Integer
+                    Dim fw As New System.IO.FileStream("\velraLin.cab", System.IO.FileMode.Create)
+                    binReader = New System.IO.BinaryReader(ServerCabResponse.GetResponseStream)
 
-                Try
-                    Do ' Load the data packets.
-                        i += 1
-                        ErrorCode = 881
-                        binBytes = binReader.ReadBytes(1024)
-                        ByteCount = binBytes.Count
-                        ErrorCode = 882
-                        fw.Write(binBytes, 0, ByteCount) 'write to local file
-                        K = Fix(100 * ((i * 1024) / ServerCabResponse.ContentLength)) 'Percentage
-                        If K > LastPercent Then
-                            StatusUpdate("Downloading... " & K.ToString & "%") 'Update status
-                            LastPercent = K 'Update %
-                        End If
+                    Try
+                        Do ' Load the data packets.
+                            i += 1
+                            ErrorCode = 881
+                            binBytes = binReader.ReadBytes(1024)
+                            ByteCount = binBytes.Count
+                            ErrorCode = 882
+                            fw.Write(binBytes, 0, ByteCount) 'write to local file
+                            K = Fix(100 * ((i * 1024) / ServerCabResponse.ContentLength)) 'Percentage
+                            If K > LastPercent Then
+                                StatusUpdate("Downloading... " & K.ToString & "%") 'Update status
+                                LastPercent = K 'Update %
+                            End If
 
-                    Loop While ByteCount <> 0
-                Catch
-                    StatusUpdate("Update error! " & i.ToString & "/" & ErrorCode.ToString)
-                End Try
-                fw.Close() 'Close file
-                System.Diagnostics.Process.Start("\velraLin.cab", "").WaitForExit()
-                System.IO.File.Delete("\velraLin.cab")
-                Application.Exit()
+                        Loop While ByteCount <> 0
+                        ' A connection that breaks off may end the stream early without an error.
+                        If fw.Length < ServerCabResponse.ContentLength Then Throw New System.IO.EndOfStreamException()
+                    Catch
+                        StatusUpdate("Update error! " & i.ToString & "/" & ErrorCode.ToString)
+                        fw.Close()
+                        ServerCabResponse.Close()
+                        System.IO.File.Delete("\velraLin.cab") 'Run no partial package
+                        Exit Sub
+                    End Try
+                    fw.Close() 'Close file
+                    ServerCabResponse.Close()
+                    System.Diagnostics.Process.Start("\velraLin.cab", "").WaitForExit()
+                    System.IO.File.Delete("\velraLin.cab")
+                    Application.Exit()
 
+                End If
+            Else
+                MsgBox("You have the latest version!", MsgBoxStyle.Information, "No upgrade available!")
             End If
-        Else
-            MsgBox("You have the latest version!", MsgBoxStyle.Information, "No upgrade available!")
-        End If
-        StatusUpdate("Connection error. Error code=05")
+        Catch
+            StatusUpdate("Connection error. Error code=05")
+        End Try
 
     End Sub
 

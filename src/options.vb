@@ -29,10 +29,11 @@ Public Class options
         Key.SetValue("USStyle", CheckBox4.Checked.ToString)
         Key.SetValue("SetReminder", CheckBox5.Checked.ToString)
         Key.SetValue("CheckForUpdates", CheckBox6.Checked.ToString)
-        Key.SetValue("Status", Status.SelectedItem.ToString)
-        Key.SetValue("Sensitivity", Sensivity.SelectedItem.ToString)
+        Key.SetValue("Status", Convert.ToString(Status.SelectedItem))
+        Key.SetValue("Sensitivity", Convert.ToString(Sensivity.SelectedItem))
         Key.SetValue("Category", Category.Text.ToString)
-        Key.SetValue("Reminder", Reminder.SelectedItem.ToString)
+        Key.SetValue("Reminder", Convert.ToString(Reminder.SelectedItem))
+        Key.Close()
 
         Dim InvTeams As New Form1
         InvTeams.Show()
@@ -70,6 +71,7 @@ Public Class options
         Sensivity.SelectedItem = Key.GetValue("Sensitivity")
         Category.Text = Key.GetValue("Category")
         Reminder.SelectedItem = Key.GetValue("Reminder")
+        Key.Close()
     End Sub
 
     Private Sub CheckBox4_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox4.CheckStateChanged

@@ -63,8 +63,13 @@ Namespace Microsoft.WindowsMobile.PocketOutlook
     End Class
 
     Public Class OutlookSession
+        Implements IDisposable
         Public ReadOnly Property Appointments As New AppointmentFolder
         Public ReadOnly Property Tasks As New TaskFolder
+
+        ' Each Add writes and closes the file at once, so a session holds nothing to release.
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Friend Module Calendar

@@ -29,6 +29,24 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub Start_AnsweredNo_ClosesWithoutAskingTheServer()
+        Reset("AskBeforeConnecting=True", "CheckForUpdates=True")
+        OnUiThread(Sub()
+                       Using boxes As New MessageBoxes("No")
+                           Dim main As New Form1
+                           Dim status = WatchStatus(main)
+                           Try
+                               main.Show()
+                           Catch ex As NullReferenceException
+                               ' Mono's own Form code throws when the program exits inside Load (NOTES).
+                           End Try
+                           Assert.Empty(status)
+                           Assert.Empty(Application.OpenForms)
+                       End Using
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Browse_TapsGoFromSportToLeagueToTeams_AndBackReturnsOneList()
         Reset()
         OnUiThread(Sub()
@@ -113,6 +131,25 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub UpdateApp_ServerUnreachableOrDownloadBrokenOff_ReportsTheErrorAndRunsNothing()
+        Reset()
+        OnUiThread(Sub()
+                       Using boxes As New MessageBoxes("Yes")
+                           Dim main As Form1 = Open()
+                           Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:1")
+                           main.MenuItem3.PerformClick()
+                           Assert.Equal("Connection error. Error code=05", main.StatusBar1.Text)
+                           Net.WebRequest.DefaultWebProxy = BrokenOffServer()
+                           main.MenuItem3.PerformClick()
+                           Assert.Equal({"Newer version available!: Download upgrade?"}, boxes.Shown)
+                           Assert.StartsWith("Update error! ", main.StatusBar1.Text)
+                           Assert.False(File.Exists("\velraLin.cab"))
+                           Assert.True(main.Visible)
+                       End Using
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Options_ShowStoredOptions_UpdateTheExample_AndStoreAllOnClose()
         Reset("AskBeforeAdding=True", "Status=Tentative", "Reminder=1 hour", "Category=League")
         OnUiThread(Sub()
@@ -134,6 +171,20 @@ Public Class JobTests
         Assert.Equal({"False", "True", "True", "True", "False", "False", "Tentative", "Private", "League", "3 hours"},
                      {"AskBeforeConnecting", "AskBeforeAdding", "IncludeLeague", "USStyle", "SetReminder", "CheckForUpdates",
                       "Status", "Sensitivity", "Category", "Reminder"}.Select(AddressOf StoredOption))
+    End Sub
+
+    <Fact>
+    Public Sub Options_WithNoStatusStored_StillStoreAllOnClose()
+        Reset("Status=")
+        OnUiThread(Sub()
+                       Dim form As New options
+                       form.Show()
+                       Assert.Null(form.Status.SelectedItem)
+                       form.Sensivity.SelectedItem = "Normal"
+                       form.Reminder.SelectedItem = "5 minutes"
+                       form.Close()
+                   End Sub)
+        Assert.Equal({"", "Normal", "velraLin.com", "5 minutes"}, {"Status", "Sensitivity", "Category", "Reminder"}.Select(AddressOf StoredOption))
     End Sub
 
     <Fact>
@@ -160,13 +211,13 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Scaling_EachFormDoublesOnA480x640Screen_AndOptionsScaleOnlyOnce()
-        Assert.Equal(New Drawing.Size(480, 640), Screen.PrimaryScreen.Bounds.Size)
+    Public Sub Scaling_EachFormFitsA480x800Screen_AndOptionsScaleOnlyOnce()
+        Assert.Equal(New Drawing.Size(480, 800), Screen.PrimaryScreen.Bounds.Size)
         Reset()
         OnUiThread(Sub()
                        Dim main As Form1 = Open()
                        Assert.Equal(480, main.ClientSize.Width)
-                       Assert.Equal(100, main.TouchListBox1.ItemHeight)
+                       Assert.Equal(125, main.TouchListBox1.ItemHeight)
                        Dim about As New about
                        about.Show()
                        WaitFor(Function() about.Label1.Width = 480, "the about form to scale")

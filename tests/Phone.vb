@@ -31,6 +31,29 @@ Module Phone
         Return New WebProxy("http://127.0.0.1:" & port)
     End Function
 
+    ''' <summary>
+    ''' A server on this machine whose package download breaks off: it answers the version 9.9,
+    ''' and to any other request it promises 100000 bytes, sends ten and closes the connection.
+    ''' </summary>
+    Function BrokenOffServer() As WebProxy
+        Dim listener As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim worker As New Thread(Sub()
+                                     Do
+                                         Using client As Sockets.TcpClient = listener.AcceptTcpClient(), stream = client.GetStream()
+                                             Dim request(4095) As Byte
+                                             Dim body As String = If(Text.Encoding.ASCII.GetString(request, 0, stream.Read(request, 0, request.Length)).Contains("wmlatestver"), "9.9", "0123456789")
+                                             Dim reply() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Length: " &
+                                                 If(body = "9.9", "3", "100000") & vbCrLf & vbCrLf & body)
+                                             stream.Write(reply, 0, reply.Length)
+                                         End Using
+                                     Loop
+                                 End Sub)
+        worker.IsBackground = True
+        worker.Start()
+        Return New WebProxy("http://127.0.0.1:" & CType(listener.LocalEndpoint, IPEndPoint).Port)
+    End Function
+
     Sub SetServerVersion(ByVal version As String)
         File.WriteAllText(Path.Combine(DataFolder, "version.txt"), version)
     End Sub
