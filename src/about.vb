@@ -18,8 +18,8 @@ Public Class about
     End Sub
 
     Private Sub about_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
-        Dim frm7 As New Form1
-        frm7.Show()
+        Dim MainForm As New Form1
+        MainForm.Show()
         Me.Hide()
     End Sub
 

@@ -21,7 +21,7 @@ Partial Class options
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(options))
         Me.Status = New System.Windows.Forms.ComboBox()
-        Me.Sensivity = New System.Windows.Forms.ComboBox()
+        Me.Sensitivity = New System.Windows.Forms.ComboBox()
         Me.Category = New System.Windows.Forms.ComboBox()
         Me.Reminder = New System.Windows.Forms.ComboBox()
         Me.Label1 = New System.Windows.Forms.Label()
@@ -55,16 +55,16 @@ Partial Class options
         Me.Status.Size = New System.Drawing.Size(100, 22)
         Me.Status.TabIndex = 2
         '
-        'Sensivity
+        'Sensitivity
         '
-        Me.Sensivity.Items.Add("Confidential")
-        Me.Sensivity.Items.Add("Normal")
-        Me.Sensivity.Items.Add("Personal")
-        Me.Sensivity.Items.Add("Private")
-        Me.Sensivity.Location = New System.Drawing.Point(120, 151)
-        Me.Sensivity.Name = "Sensivity"
-        Me.Sensivity.Size = New System.Drawing.Size(100, 22)
-        Me.Sensivity.TabIndex = 3
+        Me.Sensitivity.Items.Add("Confidential")
+        Me.Sensitivity.Items.Add("Normal")
+        Me.Sensitivity.Items.Add("Personal")
+        Me.Sensitivity.Items.Add("Private")
+        Me.Sensitivity.Location = New System.Drawing.Point(120, 151)
+        Me.Sensitivity.Name = "Sensitivity"
+        Me.Sensitivity.Size = New System.Drawing.Size(100, 22)
+        Me.Sensitivity.TabIndex = 3
         '
         'Category
         '
@@ -109,7 +109,7 @@ Partial Class options
         Me.Label2.Location = New System.Drawing.Point(13, 151)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(85, 20)
-        Me.Label2.Text = "Sensivity"
+        Me.Label2.Text = "Sensitivity"
         Me.Label2.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
         'Label3
@@ -206,7 +206,7 @@ Partial Class options
         Me.TabPage2.Controls.Add(Me.ExampleText)
         Me.TabPage2.Controls.Add(Me.CheckBox4)
         Me.TabPage2.Controls.Add(Me.CheckBox3)
-        Me.TabPage2.Controls.Add(Me.Sensivity)
+        Me.TabPage2.Controls.Add(Me.Sensitivity)
         Me.TabPage2.Controls.Add(Me.Status)
         Me.TabPage2.Controls.Add(Me.Label4)
         Me.TabPage2.Controls.Add(Me.Category)
@@ -262,7 +262,7 @@ Partial Class options
 
     End Sub
     Friend WithEvents Status As System.Windows.Forms.ComboBox
-    Friend WithEvents Sensivity As System.Windows.Forms.ComboBox
+    Friend WithEvents Sensitivity As System.Windows.Forms.ComboBox
     Friend WithEvents Category As System.Windows.Forms.ComboBox
     Friend WithEvents Reminder As System.Windows.Forms.ComboBox
     Friend WithEvents Label1 As System.Windows.Forms.Label

@@ -30,13 +30,13 @@ Public Class options
         Key.SetValue("SetReminder", CheckBox5.Checked.ToString)
         Key.SetValue("CheckForUpdates", CheckBox6.Checked.ToString)
         Key.SetValue("Status", Convert.ToString(Status.SelectedItem))
-        Key.SetValue("Sensitivity", Convert.ToString(Sensivity.SelectedItem))
+        Key.SetValue("Sensitivity", Convert.ToString(Sensitivity.SelectedItem))
         Key.SetValue("Category", Category.Text.ToString)
         Key.SetValue("Reminder", Convert.ToString(Reminder.SelectedItem))
         Key.Close()
 
-        Dim InvTeams As New Form1
-        InvTeams.Show()
+        Dim MainForm As New Form1
+        MainForm.Show()
         Me.Hide()
     End Sub
 
@@ -68,7 +68,7 @@ Public Class options
         CheckBox6.Checked = Key.GetValue("CheckForUpdates")
 
         Status.SelectedItem = Key.GetValue("Status")
-        Sensivity.SelectedItem = Key.GetValue("Sensitivity")
+        Sensitivity.SelectedItem = Key.GetValue("Sensitivity")
         Category.Text = Key.GetValue("Category")
         Reminder.SelectedItem = Key.GetValue("Reminder")
         Key.Close()

@@ -180,7 +180,7 @@ Public Class JobTests
                        Dim form As New options
                        form.Show()
                        Assert.Null(form.Status.SelectedItem)
-                       form.Sensivity.SelectedItem = "Normal"
+                       form.Sensitivity.SelectedItem = "Normal"
                        form.Reminder.SelectedItem = "5 minutes"
                        form.Close()
                    End Sub)
