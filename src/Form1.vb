@@ -349,16 +349,15 @@ Public Class Form1
     End Sub
 
     Private Sub Set_resolution()
-        Dim hScaleFA As Single
-        Dim vScaleFA As Single
+        Dim hScaleFactor As Single
+        Dim vScaleFactor As Single
         Dim myMonitorSize As System.Drawing.Size = OpenNETCF.Windows.Forms.SystemInformation2.PrimaryMonitorSize
-        vScaleFA = myMonitorSize.Height / 320
-        myMonitorSize = OpenNETCF.Windows.Forms.SystemInformation2.PrimaryMonitorSize
-        hScaleFA = myMonitorSize.Width / 240
-        Dim factor As New SizeF(hScaleFA, vScaleFA)
+        vScaleFactor = myMonitorSize.Height / 320
+        hScaleFactor = myMonitorSize.Width / 240
+        Dim factor As New SizeF(hScaleFactor, vScaleFactor)
         Me.Scale(factor)
-        TouchListBox1.Width = hScaleFA * 240
-        TouchListBox1.ItemHeight = vScaleFA * 50
+        TouchListBox1.Width = hScaleFactor * 240
+        TouchListBox1.ItemHeight = vScaleFactor * 50
         TouchListBox1.Height = StatusBar1.Location.Y
 
     End Sub

@@ -25,11 +25,11 @@ Public Class about
 
     Private Sub Set_resolution()
         ' set auto orientated resolution
-        Dim ratio_H As Single = SystemInformation2.PrimaryMonitorSize.Height / 320
+        Dim vScaleFactor As Single = SystemInformation2.PrimaryMonitorSize.Height / 320
         ' Ratios against the 240x320 design size: a 480x640 screen gives 2 on both axes.
-        Dim ratio_W As Single = SystemInformation2.PrimaryMonitorSize.Width / 240
-        Dim now_ratio = New SizeF(ratio_W, ratio_H)
-        Me.Scale(now_ratio)
+        Dim hScaleFactor As Single = SystemInformation2.PrimaryMonitorSize.Width / 240
+        Dim factor = New SizeF(hScaleFactor, vScaleFactor)
+        Me.Scale(factor)
         ' from now on, we will able to set controls location with the normal resolution according to VGA (240 X 320), and we need to set font manually
     End Sub
 

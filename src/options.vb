@@ -1,6 +1,5 @@
 Imports Microsoft.Win32
 Imports OpenNETCF.Windows.Forms.SystemInformation2
-Imports System.Drawing.SizeF
 
 Public Class options
     ''' <summary>
@@ -41,12 +40,12 @@ Public Class options
     End Sub
 
     Private Sub Set_resolution()
-        Dim vaScalingFactor, hoScalingFactor As Single
+        Dim vScaleFactor, hScaleFactor As Single
         ' The layout is designed for 240x320. A 480x640 screen gives factors of 2 and 2.
-        vaScalingFactor = (PrimaryMonitorSize.Height / 320)
-        hoScalingFactor = (PrimaryMonitorSize.Width / 240)
-        Dim NewScaleFactor As New SizeF(hoScalingFactor, vaScalingFactor)
-        Me.Scale(NewScaleFactor)
+        vScaleFactor = (PrimaryMonitorSize.Height / 320)
+        hScaleFactor = (PrimaryMonitorSize.Width / 240)
+        Dim factor As New SizeF(hScaleFactor, vScaleFactor)
+        Me.Scale(factor)
     End Sub
 
     Private Sub options_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
