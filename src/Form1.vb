@@ -1,9 +1,4 @@
 Imports Microsoft.Win32
-Imports System.Data
-Imports System
-Imports System.Data.Common
-Imports System.Reflection
-Imports System.Globalization
 Imports mirabyte.Mobile.TouchControls
 
 Public Class Form1
@@ -64,7 +59,7 @@ Public Class Form1
 
         If Registry.CurrentUser.CreateSubKey("SOFTWARE\velraLin.com\").GetValue("CheckForUpdates") And AlreadyAskedToUpdate = False Then
             Dim ServerUri As New Uri("http://www.velraLin.com/wmlatestver.php")
-            Dim LatestVer, DownloadStr As String
+            Dim LatestVer As String
             StatusUpdate("Checking for update...")
             AlreadyAskedToUpdate = True
             Try
@@ -184,14 +179,10 @@ Public Class Form1
                 StatusUpdate("Downloading...")
                 Dim DownloadStr As String = Clientinstream.ReadToEnd()
                 ClientResponse.Close()
-                ErrorCode = 36
-                ErrorCode = 361
-                ErrorCode = 362
                 ErrorCode = 363
                 Dim IC() = DownloadStr.Split("{")
                 ErrorCode = 37
                 Array.Clear(IC, (IC.Length - 1), 1)
-                Dim i As Integer = 0
                 Dim ReturnMsg As MsgBoxResult
                 ErrorCode = 38
                 If Registry.CurrentUser.CreateSubKey("SOFTWARE\velraLin.com\").GetValue("AskBeforeAdding") Then
@@ -215,7 +206,7 @@ Public Class Form1
 
                             ErrorCode = 41
                             If Registry.CurrentUser.OpenSubKey("SOFTWARE\velraLin.com\").GetValue("IncludeLeague") Then
-                                NewAppointment.Subject = SLeague.ToString & ": "
+                                NewAppointment.Subject = SLeague & ": "
                             End If
 
                             ErrorCode = 42
@@ -227,10 +218,6 @@ Public Class Form1
                             End If
 
                             ErrorCode = 43
-                            Dim dayLoc As TimeZone = TimeZone.CurrentTimeZone
-                            Dim changes As DaylightTime = dayLoc.GetDaylightChanges(DateAndTime.Year(SplitIC(2)))
-                            Dim delta As TimeSpan = changes.Delta
-
                             If SplitIC(2) = SplitIC(3) Then
                                 'Full day event
                                 NewAppointment.AllDayEvent = True
@@ -259,11 +246,11 @@ Public Class Form1
                                 Case "velraLin.com"
                                     NewAppointment.Categories = "velraLin.com"
                                 Case "Team's name"
-                                    NewAppointment.Categories = STeam.ToString
+                                    NewAppointment.Categories = STeam
                                 Case "Sport"
-                                    NewAppointment.Categories = SSport.ToString
+                                    NewAppointment.Categories = SSport
                                 Case "League"
-                                    NewAppointment.Categories = SLeague.ToString
+                                    NewAppointment.Categories = SLeague
                             End Select
                             ErrorCode = 48
                             Select Case Registry.CurrentUser.OpenSubKey("SOFTWARE\velraLin.com\").GetValue("Status")
@@ -326,7 +313,7 @@ Public Class Form1
                         Dim NewTask As New Microsoft.WindowsMobile.PocketOutlook.Task()
                         ErrorCode = 53
                         NewTask.Subject = "Download events from velraLin.com"
-                        NewTask.Body = "Today is the last event you have in your calendar for " & SLeague.ToString & " - " & STeam.ToString & ". Don't forget to download the coming events from velraLin.com..."
+                        NewTask.Body = "Today is the last event you have in your calendar for " & SLeague & " - " & STeam & ". Don't forget to download the coming events from velraLin.com..."
                         NewTask.StartDate = FirstDate
                         NewTask.DueDate = FirstDate
                         NewTask.ReminderSet = True
@@ -340,7 +327,7 @@ Public Class Form1
                     StatusUpdate("iCalendars added!")
                     ErrorCode = 57
                 End If
-            Catch err As Exception
+            Catch
                 StatusUpdate("Network error! Error code=" & ErrorCode.ToString)
             End Try
         End If
@@ -364,7 +351,7 @@ Public Class Form1
 
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         Dim ServerUri As New Uri("http://www.velraLin.com/wmlatestver.php")
-        Dim LatestVer, DownloadStr As String
+        Dim LatestVer As String
         StatusUpdate("Checking for update...")
         Try
             Dim ClientRequest As System.Net.HttpWebRequest = _
@@ -449,7 +436,6 @@ Public Class Form1
     Private Sub FillTouchList(ByVal ItemString As String)
         ItemString = ItemString.Remove(ItemString.Length - 2, 2)
         ItemsArray = ItemString.Split("#"c)
-        Dim x As Integer = 0
         ErrorCode = 221
         TouchListBox1.SelectedIndex = -1
         TouchListBox1.Items.RemoveRange(0, TouchListBox1.Items.Count)
@@ -509,7 +495,7 @@ Public Class Form1
                 ClientResponse.Close()
                 FillTouchList(DownloadStr)
                 StatusUpdate("Select a sport!")
-            Catch err As Exception
+            Catch
                 StatusUpdate("No network connection! Error code=02")
             End Try
         End If

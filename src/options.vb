@@ -30,7 +30,7 @@ Public Class options
         Key.SetValue("CheckForUpdates", CheckBox6.Checked.ToString)
         Key.SetValue("Status", Convert.ToString(Status.SelectedItem))
         Key.SetValue("Sensitivity", Convert.ToString(Sensitivity.SelectedItem))
-        Key.SetValue("Category", Category.Text.ToString)
+        Key.SetValue("Category", Category.Text)
         Key.SetValue("Reminder", Convert.ToString(Reminder.SelectedItem))
         Key.Close()
 
