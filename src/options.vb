@@ -62,7 +62,7 @@ Public Class options
         ' value differs from the current state, so the preview might not otherwise reflect the
         ' stored options.
         SetIncludeLeague()
-        SetStyle()
+        SetUSStyle()
         CheckBox5.Checked = Key.GetValue("SetReminder")
         CheckBox6.Checked = Key.GetValue("CheckForUpdates")
 
@@ -74,10 +74,10 @@ Public Class options
     End Sub
 
     Private Sub CheckBox4_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox4.CheckStateChanged
-        SetStyle()
+        SetUSStyle()
     End Sub
 
-    Private Sub SetStyle()
+    Private Sub SetUSStyle()
         If CheckBox4.Checked = True Then
             Text2 = "Away @ Home "
         Else
